@@ -1975,7 +1975,7 @@ lerr:
     Public Sub LoadNetPath(ByVal pathnew As String)
         On Error GoTo lerr
         pathnew = Trim(pathnew)
-        If Right(pathnew, 1) <> "\" Then pathnew = pathnew & "\"
+        If Right(pathnew, 1) <> Path.DirectorySeparatorChar Then pathnew = pathnew & Path.DirectorySeparatorChar
         ' A folder counts as valid only when catnames.fil is in it.
         Dim checkpath As FileInfo = New FileInfo(pathnew & "catnames.fil")
         If checkpath.Exists = False Then

@@ -257,7 +257,7 @@ Public Class importForm
         System.Windows.Forms.Application.DoEvents()
 
         On Error Resume Next
-        System.IO.Directory.CreateDirectory(NetPath & "Pictures\")
+        System.IO.Directory.CreateDirectory(NetPath & "Pictures")
         FileListBox1.Pattern = "*.pb9"
         For i = 0 To FileListBox1.Items.Count - 1
             FileListBox1.SetSelected(i, True)
@@ -301,7 +301,7 @@ Public Class importForm
 
         FileCopy(frompath & "garronex.dat", NetPath & "garronex.dat")
 
-        System.IO.Directory.CreateDirectory(NetPath & "docman\")
+        System.IO.Directory.CreateDirectory(NetPath & "docman")
         ' Only the list is pointed at docman. frompath is left unchanged, so copies build their
         ' paths from it.
         FileListBox1.Path = frompath & "docman\"
@@ -343,9 +343,9 @@ Public Class importForm
         ' Cancel leaves FileName empty, and the old path is then kept.
         If temp = "" Then Exit Sub
 
-        ' The trailing backslash is kept, so D:\Old\GARRONEX.DAT gives D:\Old\, ready for file
+        ' The trailing separator is kept, so D:\Old\GARRONEX.DAT gives D:\Old\, ready for file
         ' names to be appended.
-        frompath = Trim(temp.Substring(0, temp.LastIndexOf("\") + 1))
+        frompath = Trim(temp.Substring(0, temp.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1))
         FPathbox.Text = frompath
         ChDir(tpath)
         FileListBox1.Path = frompath
