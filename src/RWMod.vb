@@ -1810,7 +1810,7 @@ lerr:
                 On Error Resume Next
                 ' Pictures are copied only when the name resolves inside the Pictures folder. The
                 ' folder named at 158 is used when present, otherwise frompath.
-                If Trim(partrec0.partpict0) <> "" AndAlso InsideFolder(NetPath & "Pictures\", Trim(partrec0.partpict0)) Then
+                If Trim(partrec0.partpict0) <> "" AndAlso InsideFolder(NetPath & "Pictures", Trim(partrec0.partpict0)) Then
                     If Trim(Mid(Line032, 158, 30)) <> "" Then
                         FileCopy(Trim(Mid(Line032, 158, 30)) & Trim(partrec0.partpict0), NetPath & "Pictures\" & Trim(partrec0.partpict0))
                     Else
