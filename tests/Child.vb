@@ -8,8 +8,7 @@ Module Child
     Sub Main(ByVal args() As String)
         DialogAnswers.Echo = True
         Using answers As New DialogAnswers(args.Skip(1).ToArray())
-            Dim form As Global.import.importForm = Global.import.My.MyProject.Forms.importForm
-            form.Show()
+            Dim form As Global.import.importForm = ShowForm()
             If args(0) = "exit" Then form.Button1.PerformClick()
             If args(0) = "import" Then
                 form.BrowseBut.PerformClick()

@@ -1,12 +1,5 @@
 Public Class FormTests
 
-    ''' <summary>Shows the program's form on this thread, which runs importForm_Load.</summary>
-    Private Shared Function ShowForm() As importForm
-        Dim form As importForm = Global.import.My.MyProject.Forms.importForm
-        form.Show()
-        Return form
-    End Function
-
     <Fact>
     Public Sub StartSetsCompanyFolderNameTitleAndHeader()
         NewFolder(2, "Second Shop", "shop2")

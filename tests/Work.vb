@@ -51,6 +51,16 @@ Friend Module Work
     End Function
 
     ''' <summary>
+    ''' Shows the program's form, its default instance on this thread, which runs
+    ''' importForm_Load.
+    ''' </summary>
+    Public Function ShowForm() As importForm
+        Dim form As importForm = Global.import.My.MyProject.Forms.importForm
+        form.Show()
+        Return form
+    End Function
+
+    ''' <summary>
     ''' Runs a job on a new thread of its own, as the program runs its form, so that each test
     ''' gets new default form instances.
     ''' </summary>
