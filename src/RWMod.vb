@@ -24,12 +24,13 @@ Module RWmod
         Exit Sub
 
 lerr:
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         ' Errors 70 (permission denied) and 75 (path/file access error) mean the file is held
-        ' elsewhere. The empty loop waits, then Resume retries the failing statement. There is no
-        ' retry limit, so a lock that never clears keeps this looping.
-        If (Err.Number = 70) Or _
-        (Err.Number = 75) Then
+        ' elsewhere. The empty loop waits, then Resume retries the failing statement, up to 1,000
+        ' times; a lock that never clears is then reported below. retries is not reset by Resume.
+        If ((Err.Number = 70) Or _
+        (Err.Number = 75)) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Beep()
@@ -53,8 +54,9 @@ lerr:
         Exit Sub
 
 lerr:
-        Dim jerrcnt As Integer
-        If (Err.Number = 70) Then
+        Dim jerrcnt, retries As Integer
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -97,8 +99,9 @@ lerr:
         Exit Sub
 
 DunOpen:
-        Dim jerrcnt As Integer
-        If (Err.Number = 70) Then
+        Dim jerrcnt, retries As Integer
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -121,7 +124,7 @@ DunOpen:
         importForm.FileListBox1.Refresh()
         Dim OK As Integer
         Dim file1 As Long = 1
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         Dim fsdfil As FileStream = New FileStream(fromname, _
         FileMode.Open, FileAccess.Read, FileShare.Read, 1)
         FileOpen(1, ToName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, Tln)
@@ -229,7 +232,8 @@ DunOpen:
         On Error Resume Next
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -256,7 +260,7 @@ lerr:
 
         importForm.FileListBox1.Refresh()
         Dim OK As Integer = 1
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         FileOpen(1, fcatName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, fcln)
         FileOpen(3, ToName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, Tln)
         ' All 150 category slots get an XXX placeholder first, so every number has a record. This
@@ -334,7 +338,8 @@ lerr:
         End If
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -362,7 +367,7 @@ lerr:
 
         importForm.FileListBox1.Refresh()
         Dim OK As Integer = 1
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         Dim i As Integer
         Dim Rub As String
         FileOpen(2, ToName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, Tln)
@@ -410,7 +415,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -431,7 +437,7 @@ lerr:
         ' temp.tmp is gone and the open below reaches lerr.
         SetFileStart(fname, fln)
         'fln = file length
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         On Error GoTo lerr
         'these are totals for each month
         FileOpen(1, openname, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, tln)
@@ -458,7 +464,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -477,7 +484,7 @@ lerr:
 
     Public Sub loadbanktots(ByVal fbtname As String, ByVal openname As String, ByVal rcnum As Integer, 
     ByVal fbtln As Integer, ByVal tln As Integer)
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         On Error GoTo lerr
         FileOpen(1, openname, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, tln)
@@ -515,7 +522,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -529,7 +537,7 @@ lerr:
 
     Public Sub loadLhead(ByVal fname As String, ByVal openname As String, ByVal rcnum As Integer, _
     ByVal fln As Integer, ByVal tln As Integer)
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         On Error GoTo lerr
         importForm.FileListBox1.Refresh()
         FileCopy(fname, NetPath & "temp.ab0")
@@ -587,7 +595,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -606,7 +615,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         Dim file1 As Long = 1
         Dim fsdfil As FileStream = New FileStream(fromname, _
@@ -693,7 +702,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -713,7 +723,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         Dim file1 As Long = 1
         Dim fsdfil As FileStream = New FileStream(fromname, _
@@ -800,7 +810,8 @@ lerr:
         FileClose(1)
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -820,7 +831,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         Dim file1 As Long = 1
         Dim fsdfil As FileStream = New FileStream(fromname, _
@@ -901,7 +912,8 @@ lerr:
         FileClose(1)
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -921,7 +933,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         Dim myync As String
         ' Asked once per import. The answer goes into pointYN0 of every customer, and No is the
@@ -1015,7 +1027,8 @@ lerr:
         FileClose(1)
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1036,7 +1049,7 @@ lerr:
     , ByVal fBln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.counterlabel.Text = 0 & " " & fTname
         importForm.FileListBox1.Refresh()
         ' 20 lines per first page, written as one record below.
@@ -1221,7 +1234,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1244,7 +1258,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         ' ReDim (59) gives 60 lines per continuation page, written as one record.
         ReDim IvBot20.linepg20(59)
@@ -1334,7 +1348,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1357,7 +1372,7 @@ lerr:
     , ByVal fBln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.counterlabel.Text = 0 & " " & fTname
         importForm.FileListBox1.Refresh()
         ReDim IvBot10.linepg10(19)
@@ -1511,7 +1526,8 @@ lerr:
         End If
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1537,7 +1553,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         ReDim IvBot20.linepg20(59)
         importForm.counterlabel.Text = 0 & " " & fromname
@@ -1606,7 +1622,8 @@ lerr:
         End If
         Exit Sub
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1630,7 +1647,7 @@ lerr:
     , ByVal fBln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.FileListBox1.Refresh()
         importForm.counterlabel.Text = 0 & " " & fTname
         Dim tax As Decimal
@@ -1834,7 +1851,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume
@@ -1859,7 +1877,7 @@ lerr:
     , ByVal fln As Integer _
     , ByVal Tln As Integer)
         On Error GoTo lerr
-        Dim jerrcnt As Integer
+        Dim jerrcnt, retries As Integer
         importForm.CounterLabel.Text = 0 & " " & fromname
         importForm.FileListBox1.Refresh()
         ' ReDim (12) gives 13 slots, 0 to 12.
@@ -1942,7 +1960,8 @@ lerr:
         Exit Sub
 
 lerr:
-        If (Err.Number = 70) Then
+        If (Err.Number = 70) And retries < 1000 Then
+            retries = retries + 1
             For jerrcnt = 1 To 1000000
             Next
             Resume

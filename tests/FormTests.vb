@@ -16,6 +16,15 @@ Public Class FormTests
                            Assert.True(File.Exists(Path.Combine("shop2", "pinSetup01.fil")))
                        End Using
                    End Sub)
+        ' A Util.fil that another program keeps locked is reported after the retries.
+        Using held As New FileStream("Util.fil", FileMode.Open, FileAccess.Read, FileShare.None)
+            OnUiThread(Sub()
+                           Using answers As New DialogAnswers("OK")
+                               loadNoPath("Util.fil", 0, 1, 2, utln)
+                               Assert.Contains(": Util.fil Record could not be loaded  75", answers.Seen.Single())
+                           End Using
+                       End Sub)
+        End Using
     End Sub
 
     <Fact>

@@ -62,7 +62,7 @@ Friend Module Work
 
     ''' <summary>
     ''' Runs a job on a new thread of its own, as the program runs its form, so that each test
-    ''' gets new default form instances.
+    ''' gets new default form instances. A job that hangs fails after a minute.
     ''' </summary>
     Public Sub OnUiThread(ByVal job As Action)
         Dim failure As Exception = Nothing
@@ -74,8 +74,9 @@ Friend Module Work
                                                End Try
                                            End Sub)
         thread.SetApartmentState(Threading.ApartmentState.STA)
+        thread.IsBackground = True
         thread.Start()
-        thread.Join()
+        If Not thread.Join(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The job did not return.")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
