@@ -238,6 +238,7 @@ lerr:
             Next
             Resume
         End If
+        notCopied = True
         MsgBox(fromname & " to " & ToName & "  " & Str(OK) & " Record could not be loaded " & Err.Description)
         ' Reset closes every open file, including any left open by the failed statement.
         Reset()
@@ -354,6 +355,7 @@ lerr:
             csdfil.Close()
         End If
         FileClose(3)
+        notCopied = True
         MsgBox(ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         OK = False
     End Sub
@@ -426,6 +428,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(2)
+        notCopied = True
         MsgBox(ToName & "  " & Str(i) & " Record could not be loaded " & Err.Description)
         OK = False
     End Sub
@@ -470,11 +473,11 @@ lerr:
             Next
             Resume
         End If
-        ' No message is shown here. A failure is reported only by SetFileStart's own message, if
-        ' at all.
         Reset()
         FileClose(1)
         rdfildat = Nothing
+        notCopied = True
+        MsgBox(openname & " Record could not be loaded " & Str(Err.Number) & " - " & Err.Description)
         If fsdfil IsNot Nothing Then
             fsdfil.Close()
         End If
@@ -531,6 +534,8 @@ lerr:
         Reset()
         FileClose(2)
         FileClose(1)
+        notCopied = True
+        MsgBox(openname & " Record could not be loaded " & Str(Err.Number) & " - " & Err.Description)
         On Error Resume Next
         Kill(NetPath & "temp.ab0")
     End Sub
@@ -604,6 +609,7 @@ lerr:
         Reset()
         FileClose(1)
         FileClose(2)
+        notCopied = True
         MsgBox(openname & " Record could not be loaded " & Str(Err.Number) & " - " & Err.Description)
         On Error Resume Next
         Kill(NetPath & "temp.ab0")
@@ -713,6 +719,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(1)
+        notCopied = True
         MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         file1 = 0
     End Sub
@@ -821,6 +828,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(1)
+        notCopied = True
         MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         file1 = 0
     End Sub
@@ -919,6 +927,7 @@ lerr:
             Resume
         End If
         Reset()
+        notCopied = True
         MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         On Error Resume Next
         rdfildat = Nothing
@@ -1033,6 +1042,7 @@ lerr:
             Next
             Resume
         End If
+        notCopied = True
         MsgBox(fromname & " to " & ToName & "  " & Str(araycnt) & " Record could not be loaded " & Err.Description)
         On Error Resume Next
         rdfildat = Nothing
@@ -1241,6 +1251,7 @@ lerr:
             Resume
         End If
         Reset()
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         On Error Resume Next
         rdfildat = Nothing
@@ -1360,6 +1371,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(1)
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         file1 = 0
     End Sub
@@ -1543,6 +1555,7 @@ lerr:
         End If
         FileClose(3)
         FileClose(1)
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         recCount = 0
     End Sub
@@ -1634,6 +1647,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(1)
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         file1 = 0
     End Sub
@@ -1822,8 +1836,7 @@ lerr:
                 partrec0.partnote0 = Trim(Mid(Line032, 78, 48)).PadRight(50)
                 ' .bmp is always appended and the result padded to 35.
                 partrec0.partpict0 = (Trim(Mid(Line032, 143, 15)) & ".bmp").PadRight(35)
-                ' From here on, errors are skipped for the rest of the procedure, later records
-                ' included. A locked target then no longer reaches the retry in lerr.
+                ' A picture that can't be copied is skipped; errors go to lerr again after it.
                 On Error Resume Next
                 ' Pictures are copied only when the name resolves inside the Pictures folder. The
                 ' folder named at 158 is used when present, otherwise frompath.
@@ -1834,6 +1847,7 @@ lerr:
                         FileCopy(frompath & Trim(partrec0.partpict0), NetPath & "Pictures\" & Trim(partrec0.partpict0))
                     End If
                 End If
+                On Error GoTo lerr
                 FilePut(3, partrec0, cnts)
             End If
             Line03 = ""
@@ -1867,6 +1881,7 @@ lerr:
             fsdfil1.Close()
         End If
         FileClose(3)
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         Endi = 0
     End Sub
@@ -1972,6 +1987,7 @@ lerr:
             fsdfil.Close()
         End If
         FileClose(1)
+        notCopied = True
         MsgBox(ToName & "  " & Str(cnts) & " Record could not be loaded " & Err.Description)
         Endi = 0
     End Sub

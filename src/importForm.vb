@@ -76,10 +76,9 @@ Public Class importForm
         BrowseBut.Enabled = False
 
         Panel1.Visible = True
-        ' From here on, any failing step is skipped silently and the import carries on with the
-        ' next file, so a missing or unreadable old file leaves its target unwritten with no
-        ' message.
-        On Error Resume Next
+        ' From here on, a failing step is marked in notCopied at lerr and the import carries on
+        ' with the next statement; the converters mark their own failures.
+        On Error GoTo lerr
 
         FileListBox1.Pattern = "ACTNAM.AB1"
         Dim i As Integer
@@ -256,7 +255,7 @@ Public Class importForm
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
 
-        On Error Resume Next
+        On Error GoTo lerr
         System.IO.Directory.CreateDirectory(NetPath & "Pictures")
         FileListBox1.Pattern = "*.pb9"
         For i = 0 To FileListBox1.Items.Count - 1
@@ -297,7 +296,7 @@ Public Class importForm
         ProgressBar1.Value = 90
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
-        On Error Resume Next
+        On Error GoTo lerr
 
         FileCopy(frompath & "garronex.dat", NetPath & "garronex.dat")
 
@@ -314,7 +313,7 @@ Public Class importForm
         ProgressBar1.Value = 95
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
-        On Error Resume Next
+        On Error GoTo lerr
         FileListBox1.Path = frompath & "Pictures\"
         FileListBox1.Pattern = "*.*"
         For i = 0 To FileListBox1.Items.Count - 1
@@ -326,8 +325,11 @@ Public Class importForm
         Me.Refresh()
         System.Windows.Forms.Application.DoEvents()
         ' End closes the program after the import instead of returning to the form.
-        MsgBox("All Files have been copied")
+        MsgBox(If(notCopied, "Some Files could not be copied", "All Files have been copied"))
         End
+lerr:
+        notCopied = True
+        Resume Next
     End Sub
 
     Private Sub BrowseBut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseBut.Click

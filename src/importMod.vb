@@ -12,6 +12,8 @@ Module importMod
     Public NetPath As String
     Public computer, pin As String
     Public frompath As String
+    ' Set by a failing import step, so the import does not end by saying all files were copied.
+    Public notCopied As Boolean
     Public counta As Integer
     Public password, lastmonth, firstmonth As Integer
     Public taxyear As String

@@ -116,6 +116,23 @@ Public Class ImportTests
     End Sub
 
     <Fact>
+    Public Sub Step3ThatCannotCopyEveryFileSaysSo()
+        Dim old As String = Path.Combine(NewFolder(1, "Shop", "shop"), "old")
+        Directory.CreateDirectory(old)
+        WriteText(Path.Combine(old, "GARRONEX.DAT"), "old data")
+        ' A converter fails: the parts file has no .2pb partner.
+        WriteText(Path.Combine(old, "Bolts.pb9"), Space(256))
+        Dim ended = RunChild("import", "OK", "OK=7", "Open=" & Path.Combine(old, "GARRONEX.DAT"), "OK", "OK")
+        Assert.Contains("Bolts.Pbf", ended.Output)
+        Assert.EndsWith(": Some Files could not be copied", ended.Output.Trim())
+        ' The import's own copy fails: the .DAT file chosen is not garronex.dat.
+        File.Move(Path.Combine(old, "GARRONEX.DAT"), Path.Combine(old, "OLD.DAT"))
+        File.Delete(Path.Combine(old, "Bolts.pb9"))
+        ended = RunChild("import", "OK", "OK=7", "Open=" & Path.Combine(old, "OLD.DAT"), "OK")
+        Assert.EndsWith(": Some Files could not be copied", ended.Output.Trim())
+    End Sub
+
+    <Fact>
     Public Sub BCaseFCapitalisesAfterSpaceDotAndCommaAndEndsInASpace()
         Assert.Equal("O'neil Mc.Donald,Jr ", BCaseF("O'NEIL mc.donald,jr", 1))
         Assert.Equal("JOHN Smith ", BCaseF("JOHN smith", 0))
