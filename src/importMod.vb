@@ -380,16 +380,16 @@ Module importMod
         <VBFixedString(1)> Dim spare0 As String
     End Structure
     Public Structure ivbot1
-        <VBFixedString(2560)> Dim linePg10() As InvLine
+        <VBFixedArray(19)> Dim linePg10() As InvLine
     End Structure
     Public IvBot10 As ivbot1
     Public Structure ivbot2
-        <VBFixedString(7680)> Dim linePg20() As InvLine
+        <VBFixedArray(59)> Dim linePg20() As InvLine
     End Structure
     Public IvBot20 As ivbot2
     ''' <summary>
-    ''' 2560 is twenty 128-character InvLine entries and 7680 is sixty, matching the widths given on
-    ''' linePg10 and linePg20.
+    ''' 2560 is twenty 128-character InvLine entries and 7680 is sixty, the lines fixed on linePg10
+    ''' and linePg20.
     ''' </summary>
     Public IvbotLn As Integer = 2560
     Public Ivbot2Ln As Integer = 7680
@@ -460,7 +460,7 @@ Module importMod
         ''' <summary>
         ''' 624 characters is thirteen 48-character salerec entries, matching saleLn.
         ''' </summary>
-        <VBFixedString(624)> Dim salesmonth0() As salerec
+        <VBFixedArray(12)> Dim salesmonth0() As salerec
     End Structure
     Public salefileRec0 As salefile
     Public Structure salerec

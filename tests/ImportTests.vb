@@ -113,6 +113,19 @@ Public Class ImportTests
         Assert.True(File.Exists(Path.Combine("shop", "garronex.dat")))
         Assert.True(File.Exists(Path.Combine("shop", "docman", "letter.doc")))
         Assert.True(File.Exists(Path.Combine("shop", "Pictures", "extra.bmp")))
+        ' The invoice and sales records read back whole through the program's own structures.
+        FileOpen(1, Path.Combine("shop", "Ainvbot.iv4"), OpenMode.Random, RecordLength:=IvbotLn)
+        FileGet(1, IvBot10, 1)
+        FileClose(1)
+        FileOpen(1, Path.Combine("shop", "Ainvbot2.iv4"), OpenMode.Random, RecordLength:=Ivbot2Ln)
+        FileGet(1, IvBot20, 1)
+        FileClose(1)
+        FileOpen(1, Path.Combine("shop", "Shop" & salesYear & ".Pbs"), OpenMode.Random, RecordLength:=saleLn)
+        FileGet(1, salefileRec0, 1)
+        FileClose(1)
+        Assert.Equal("130.00", Trim(IvBot10.linePg10(1).Sell0))
+        Assert.Equal("55.00", Trim(IvBot20.linePg20(0).Sell0))
+        Assert.Equal("100.00", Trim(salefileRec0.salesmonth0(1).partcost0))
     End Sub
 
     <Fact>
