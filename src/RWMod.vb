@@ -2029,7 +2029,7 @@ lerr:
             End
         End If
         MsgBox("Network path has been set but not saved to the Bizz Wizz Folder " & vbCr & CurDir() _
-    & vbCr & "PLEASE Check Company Setups.", MsgBoxStyle.Critical + MsgBoxStyle.Question _
+    & vbCr & "PLEASE Check Company Setups.", MsgBoxStyle.Critical _
     + MsgBoxStyle.SystemModal)
 
         NetPath = ""
