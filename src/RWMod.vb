@@ -1065,10 +1065,10 @@ lerr:
         ' 20 lines per first page, written as one record below.
         ReDim IvBot10.linepg10(19)
         FileOpen(3, ToName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, Tln)
-        ' The bottom file name is built from NetPath and pre, with 2560-byte records regardless of
+        ' The bottom file name is built from NetPath and pre, with IvbotLn-byte records regardless of
         ' Tln.
         FileOpen(1, NetPath & Trim(pre) & "invbot.iv4", _
-        OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, 2560)
+        OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, IvbotLn)
         Dim file1 As Long
         Dim file2 As Long
         Dim recCount As Integer
@@ -1390,7 +1390,7 @@ lerr:
         ReDim IvBot10.linepg10(19)
         FileOpen(3, ToName, OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, Tln)
         FileOpen(1, NetPath & Trim(pre) & "ordbot.iv4", _
-        OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, 2560)
+        OpenMode.Random, OpenAccess.Default, OpenShare.LockReadWrite, IvbotLn)
         Dim file1 As Long
         Dim file2 As Long
         Dim recCount As Integer
@@ -1826,7 +1826,6 @@ lerr:
                 partrec0.Minstk0 = "0"
                 partrec0.build0 = "0"
                 partrec0.Noprint0 = Trim(Mid(Line03, 111, 1)) & " "
-                partrec0.Hire0 = "0"
                 partrec0.Hire0 = "0"
                 partrec0.TempTag0 = Trim(Mid(Line03, 110, 1)) & " "
                 partrec0.SuppAct0 = Trim(Mid(Line03, 106, 4)) & " "

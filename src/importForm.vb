@@ -263,7 +263,7 @@ Public Class importForm
             ' Unlike the ledger names, Rub drops the dot, so Bolts.pb9 reads Bolts.pb9 and
             ' Bolts.2pb and writes Bolts.Pbf.
             Rub = Trim(FileListBox1.Text.Substring(0, FileListBox1.Text.LastIndexOf(".")))
-            RWmod.partsLOAD(frompath & Trim(Rub) & ".pb9", frompath & Trim(Rub) & ".2pb", NetPath & Trim(Rub) & ".Pbf", 0, 128, 227, 416)
+            RWmod.partsLOAD(frompath & Trim(Rub) & ".pb9", frompath & Trim(Rub) & ".2pb", NetPath & Trim(Rub) & ".Pbf", 0, 128, 227, partln)
             System.Windows.Forms.Application.DoEvents()
         Next i
         ProgressBar1.Value = 85
